@@ -55,6 +55,9 @@ Public Class ARB_MessageBox
         If Label1.PreferredWidth + 96 > CurPanel.Width Then Me.Width = Label1.PreferredWidth + 96
         ' For example, a one-line label 13 high gives a height of 123.
         Me.Height = Label1.PreferredHeight + 110
+        ' A panel that was hidden while the form was resized missed its anchoring, so the shown
+        ' one is set at the bottom centre of the form here.
+        CurPanel.Location = New Point((ClientSize.Width - CurPanel.Width) \ 2, ClientSize.Height - CurPanel.Height - 1)
         Return Me.ShowDialog()
     End Function
     ''' <summary>
@@ -86,6 +89,7 @@ Public Class ARB_MessageBox
         PictureBox1.Image = Icon
         If Label1.PreferredWidth + 96 > CurPanel.Width Then Me.Width = Label1.PreferredWidth + 96
         Me.Height = Label1.PreferredHeight + 110
+        CurPanel.Location = New Point((ClientSize.Width - CurPanel.Width) \ 2, ClientSize.Height - CurPanel.Height - 1)
         Return Me.ShowDialog()
     End Function
   
