@@ -52,7 +52,7 @@ Public Class ARB_MessageBox
         End If
         ' The form widens to fit the text, e.g. a label 300 wide with the 91-wide OkOnly panel
         ' gives a width of 396.
-        If Label1.PreferredWidth + 96 > CurPanel.Width Then Me.Width = Label1.PreferredWidth + 96
+        If Label1.PreferredWidth + 96 > Me.Width Then Me.Width = Label1.PreferredWidth + 96
         ' For example, a one-line label 13 high gives a height of 123.
         Me.Height = Label1.PreferredHeight + 110
         ' A panel that was hidden while the form was resized missed its anchoring, so the shown
@@ -87,7 +87,7 @@ Public Class ARB_MessageBox
         ' StretchImage fits a bitmap of any size into the 40 by 40 box.
         PictureBox1.SizeMode = PictureBoxSizeMode.StretchImage
         PictureBox1.Image = Icon
-        If Label1.PreferredWidth + 96 > CurPanel.Width Then Me.Width = Label1.PreferredWidth + 96
+        If Label1.PreferredWidth + 96 > Me.Width Then Me.Width = Label1.PreferredWidth + 96
         Me.Height = Label1.PreferredHeight + 110
         CurPanel.Location = New Point((ClientSize.Width - CurPanel.Width) \ 2, ClientSize.Height - CurPanel.Height - 1)
         Return Me.ShowDialog()

@@ -81,5 +81,9 @@ Public Class ARB_MessageBoxTests
         Assert.Equal(Find("Label1").PreferredWidth + 96, Box.Width)
         Press("Ok1", Function() Box.ShowArbicMessage("نعم", ArbicMsgBoxIcon.None, ArbicMsgBoxButtons.OkCancel))
         Assert.Equal(Find("OkCansel_P").Width + 36, Box.Width)
+        Press("Ok2", Function() Box.ShowArbicMessage("نعم"))
+        Assert.Equal(Find("OkOnly_P").Width + 36, Box.Width)
+        Press("Ok2", Function() Box.ShowArbicMessage("نعم", New Bitmap(8, 8)))
+        Assert.Equal(Find("OkOnly_P").Width + 36, Box.Width)
     End Sub
 End Class
