@@ -86,6 +86,7 @@ Public Class ARB_MessageBox
 
         ' StretchImage fits a bitmap of any size into the 40 by 40 box.
         PictureBox1.SizeMode = PictureBoxSizeMode.StretchImage
+        PictureBox1.Size = New Size(40, 40)
         PictureBox1.Image = Icon
         If Label1.PreferredWidth + 96 > Me.Width Then Me.Width = Label1.PreferredWidth + 96
         Me.Height = Label1.PreferredHeight + 110

@@ -43,8 +43,10 @@ Public Class ARB_MessageBoxTests
     <Fact>
     Sub BitmapMessageShowsGivenBitmapAndReturnsPressedButton()
         Dim picture As New Bitmap(64, 64)
+        Press("Ok2", Function() Box.ShowArbicMessage("تم", ArbicMsgBoxIcon.Information))
         Assert.Equal(DialogResult.Retry, Press("Retry1", Function() Box.ShowArbicMessage("فشل الاتصال", picture, ArbicMsgBoxButtons.RetryCancel, "خطأ")))
         Assert.Same(picture, Find("PictureBox1").Image)
+        Assert.Equal(New Size(40, 40), Find("PictureBox1").Size)
     End Sub
 
     <Fact>
